@@ -16,6 +16,8 @@ Public Class CDICom
         NotSpecify
         Receiving
         Received
+        ExportStart
+        ImportStart
 
         'Error
         ErTimeout = -1
@@ -91,7 +93,7 @@ Public Class CDICom
                 If cmd = CDICom.CDIComCmd.CmdExport Then
                     ' An export frame always has at least STX, command and ETX, so UBound is 2 or
                     ' more. With 201 bytes, i = 100 reports 50.
-                    RaiseEvent Progress(Me, New ComEventArgs(cmd, "", CInt(i / UBound(xdt) * 100)))
+                    RaiseEvent Progress(Me, New ComEventArgs(CDIComStatus.ExportStart, "", CInt(i / UBound(xdt) * 100)))
                 End If
 
                 ' Sending stops early if the unit has already answered with ETX.
@@ -112,7 +114,7 @@ Public Class CDICom
                 If cmd = CDICom.CDIComCmd.CmdImport Then
                     ' Import progress is measured against 1015 received characters. For example,
                     ' 507 characters report 50.
-                    RaiseEvent Progress(Me, New ComEventArgs(cmd, "", CInt(m_Buffer.Count / 1015 * 100)))
+                    RaiseEvent Progress(Me, New ComEventArgs(CDIComStatus.ImportStart, "", CInt(m_Buffer.Count / 1015 * 100)))
                 End If
 
                 If m_Status = CDICom.CDIComStatus.Received Then

@@ -210,7 +210,7 @@ Public Class CDIData
     ''' Default property, so data(i) reaches fixed map i. It is kept out of XML.
     ''' </summary>
     <Xml.Serialization.XmlIgnore()> _
-    Default Public Property FixedMap(ByVal Index As Integer) As CDIMap
+    Default Public Property Item(ByVal Index As Integer) As CDIMap
         Get
             Return m_FixedMap(Index)
         End Get

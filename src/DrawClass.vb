@@ -357,6 +357,27 @@ Public Class DSquare : Inherits DBase
         m_sc = sc
     End Sub
 
+    Sub New(p1x As Single, p1y As Single, w As Single, h As Single, rw As Single, rh As Single, ByRef brush As Brush, Optional sc As ScaleFlag = ScaleFlag.Use)
+        m_r1 = New RectangleF(p1x, p1y, w, h)
+        m_rd = New SizeF(rw, rh)
+        m_brush = brush
+        m_sc = sc
+    End Sub
+
+    Sub New(p1 As PointF, sz As SizeF, rsz As SizeF, ByRef pen As Pen, Optional sc As ScaleFlag = ScaleFlag.Use)
+        m_r1 = New RectangleF(p1, sz)
+        m_rd = rsz
+        m_pen = pen
+        m_sc = sc
+    End Sub
+
+    Sub New(p1 As PointF, sz As SizeF, rsz As SizeF, ByRef brush As Brush, Optional sc As ScaleFlag = ScaleFlag.Use)
+        m_r1 = New RectangleF(p1, sz)
+        m_rd = rsz
+        m_brush = brush
+        m_sc = sc
+    End Sub
+
     Public Overrides Sub AddGraphicsPath(ByRef gp As GraphicsPath, Optional rtx As Single = 1, Optional rty As Single = 1)
         Dim rpt0, rpt1 As PointF
 
