@@ -10,6 +10,11 @@ Public Class ComPort
     Private m_Owner As System.Windows.Forms.IWin32Window = Nothing
     Protected m_Busy As Boolean
     ''' <summary>
+    ''' Mono's SerialPort implements neither DataReceived nor the DiscardNull, ParityReplace and
+    ''' ReceivedBytesThreshold setters, which throw NotImplementedException there.
+    ''' </summary>
+    Private Shared ReadOnly m_OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    ''' <summary>
     ''' The parameterless constructor keeps this flag and a Nothing owner, so the settings dialog
     ''' opens without an owner window.
     ''' </summary>
@@ -45,14 +50,14 @@ Public Class ComPort
         With m_com
             .BaudRate = Me.m_Setting.BaudRate
             .DataBits = Me.m_Setting.DataBits
-            .DiscardNull = m_Setting.DiscardNull
+            If Not m_OnMono Then .DiscardNull = m_Setting.DiscardNull
             .DtrEnable = m_Setting.DtrEnable
             .Handshake = m_Setting.Handshake
             .Parity = m_Setting.Parity
-            .ParityReplace = m_Setting.ParityReplace
+            If Not m_OnMono Then .ParityReplace = m_Setting.ParityReplace
             .ReadBufferSize = m_Setting.ReadBufferSize
             .ReadTimeout = m_Setting.ReadTimeout
-            .ReceivedBytesThreshold = m_Setting.ReceivedBytesThreshold
+            If Not m_OnMono Then .ReceivedBytesThreshold = m_Setting.ReceivedBytesThreshold
             .RtsEnable = m_Setting.RtsEnable
             .StopBits = m_Setting.StopBits
             .WriteBufferSize = m_Setting.WriteBufferSize
@@ -76,6 +81,26 @@ Public Class ComPort
         ' Clears bytes buffered before opening so they are not taken as new data.
         m_com.DiscardInBuffer()
         m_com.DiscardOutBuffer()
+        ' Under Mono a background loop hands the waiting bytes to the DataReceived handler while
+        ' the port is open.
+        If m_OnMono Then
+            Dim th As New Threading.Thread(AddressOf PollReceived)
+            th.IsBackground = True
+            th.Start()
+        End If
+    End Sub
+
+    Private Sub PollReceived()
+        Try
+            While m_com.IsOpen
+                If m_com.BytesToRead > 0 Then
+                    m_com_DataReceived(m_com, Nothing)
+                End If
+                Threading.Thread.Sleep(10)
+            End While
+        Catch ex As Exception
+            ' The port was closed while it was being read.
+        End Try
     End Sub
 
     Protected Sub ComClose()
