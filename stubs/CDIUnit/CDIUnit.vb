@@ -29,7 +29,9 @@ Module CDIUnit
         End If
 
         Dim sjis As Text.Encoding = Text.Encoding.GetEncoding(932)
-        Using port As New FileStream(args(0), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+        ' Separate streams for each direction, so that no read buffer is ever written back.
+        Using port As New FileStream(args(0), FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1),
+              reply As New FileStream(args(0), FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
             Dim frame As New List(Of Byte)
             Dim inFrame As Boolean = False
             Do
@@ -40,13 +42,12 @@ Module CDIUnit
                     inFrame = True
                 ElseIf b = ETX AndAlso inFrame Then
                     inFrame = False
-                    Dim reply As String = Answer(sjis.GetString(frame.ToArray()))
                     Dim out As New List(Of Byte)
                     out.Add(STX)
-                    out.AddRange(sjis.GetBytes(reply))
+                    out.AddRange(sjis.GetBytes(Answer(sjis.GetString(frame.ToArray()))))
                     out.Add(ETX)
-                    port.Write(out.ToArray(), 0, out.Count)
-                    port.Flush()
+                    reply.Write(out.ToArray(), 0, out.Count)
+                    reply.Flush()
                 ElseIf inFrame Then
                     frame.Add(CByte(b))
                 End If
