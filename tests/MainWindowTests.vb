@@ -1,0 +1,74 @@
+Imports CrystalDecisions.CrystalReports.Engine
+
+''' <summary>
+''' The main window's jobs, used through its controls as the program joins them.
+''' </summary>
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub DraggingAPointWritesTheValueIntoTheMapAndItsBox()
+        Using f As frmMain = OpenImported()
+            f.btEdit.PerformClick()
+            Dim g As ucCDIGraph = f.ucCDIGraph
+            Dim ax As CDIMap.Axis = g.Map.Items(3)
+            Mouse(g, "MouseDown", g.GetScaleAxis(ax.Category, ax.Value))
+            Mouse(g, "MouseMove", g.GetScaleAxis(ax.Category, ax.Value + 2))
+            Mouse(g, "MouseUp", g.GetScaleAxis(ax.Category, ax.Value + 2))
+            Assert.Equal(ax.Value + 2, g.Map.Items(3).Value)
+            Assert.Equal((ax.Value + 2).ToString("0.0"), f.tbValue3.Text)
+
+            ' More than 10 above its neighbours is refused.
+            Mouse(g, "MouseDown", g.GetScaleAxis(ax.Category, ax.Value + 2))
+            Mouse(g, "MouseUp", g.GetScaleAxis(ax.Category, ax.Value + 14))
+            Assert.Equal(ax.Value + 2, g.Map.Items(3).Value)
+            Assert.Equal((ax.Value + 2).ToString("0.0"), f.tbValue3.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintPreviewHoldsTheMapAndTheTeamName()
+        Using f As frmMain = OpenImported()
+            f.mnPrint.PerformClick()
+            Dim pv As frmPreView = f.OwnedForms(0)
+            Dim ds As dsCDIMapData = CType(pv.CrystalReportViewer1.ReportSource, ReportDocument).DataSource
+            Assert.Equal(f.tbMapName.Text, ds.tbCDIMap.Rows(0)("Name"))
+            Assert.Equal("Team Test", ds.tbCDIMap.Rows(0)("TeamName"))
+            Assert.Equal(23, ds.tbValue.Rows.Count)
+            Assert.Equal(15000, ds.tbValue.Rows(22)("RPM"))
+            Assert.Equal(CSng(f.tbValue22.Text), ds.tbValue.Rows(22)("Value"))
+            Assert.Equal("CDI Map Report", Answers.Find(Of TabPage)(pv, Function(t) True).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SerialPortDialogSavesTheChosenPortAndCancelChangesNothing()
+        Using f As New frmMain
+            SavePort(UnitPort)
+            f.Show()
+            Using a As New Answers(Sub(d)
+                                       Answers.Find(Of ComboBox)(d, Function(c) c.Name = "cbPort").SelectedItem = SilentPort
+                                       Answers.Press("OK")(d)
+                                   End Sub,
+                                   Sub(d)
+                                       Answers.Find(Of ComboBox)(d, Function(c) c.Name = "cbPort").SelectedItem = UnitPort
+                                       Answers.Press("Cancel")(d)
+                                   End Sub)
+                f.mnSerialSetting.PerformClick()
+                Assert.Equal(SilentPort, LoadPort())
+                f.mnSerialSetting.PerformClick()
+                Assert.Equal(SilentPort, LoadPort())
+                Assert.Equal({"Serial Port", "Serial Port"}, a.Titles)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VersionShowsTheAboutBox()
+        Using f As New frmMain, a As New Answers(Answers.Press("OK"))
+            f.Show()
+            f.mnVersion.PerformClick()
+            Assert.Equal({"About CDI R/W Editor"}, a.Titles)
+        End Using
+    End Sub
+
+End Class
