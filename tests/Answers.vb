@@ -22,6 +22,16 @@ Public Class Answers
         Return Sub(f) Find(Of Button)(f, Function(b) b.Text = text).PerformClick()
     End Function
 
+    ''' <summary>
+    ''' A step that writes a path into a file dialog's name box and presses its button.
+    ''' </summary>
+    Public Shared Function FileName(ByVal path As String, ByVal button As String) As Action(Of Form)
+        Return Sub(f)
+                   Find(Of ComboBox)(f, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                   Press(button)(f)
+               End Sub
+    End Function
+
     Public Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal match As Func(Of T, Boolean)) As T
         For Each c As Control In parent.Controls
             If TypeOf c Is T AndAlso match(CType(c, T)) Then Return CType(c, T)

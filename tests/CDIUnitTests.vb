@@ -25,7 +25,7 @@ Public Class CDIUnitTests
 
     <Fact>
     Public Sub ImportFillsTheDataFromTheUnit()
-        Dim memory As String() = IO.File.ReadAllLines(IO.Path.Combine(Folder, "../../../../stubs/CDIUnit/CDIUnit.txt"))
+        Dim memory As String() = UnitMemory()
         Dim d As CDIData = Import()
         For m As Integer = 0 To 4
             Assert.Equal("STD Map", d(m).Name)

@@ -27,7 +27,12 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub PrintPreviewHoldsTheMapAndTheTeamName()
-        Using f As frmMain = OpenImported()
+        Using f As frmMain = OpenImported(), a As New Answers(Answers.Press("OK"))
+            f.cbMapSelect.SelectedValue = 7
+            f.mnPrint.PerformClick()
+            Assert.Equal({"Comfirmation:Print Map Data"}, a.Titles)
+            Assert.Empty(f.OwnedForms)
+            f.cbMapSelect.SelectedValue = 5
             f.mnPrint.PerformClick()
             Dim pv As frmPreView = f.OwnedForms(0)
             Dim ds As dsCDIMapData = CType(pv.CrystalReportViewer1.ReportSource, ReportDocument).DataSource
