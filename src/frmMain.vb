@@ -608,7 +608,8 @@ Lb_Exit:
         With Me.lbReference
             lst.Remove(li)
             .DataSource = Nothing
-            .DataSource = lst
+            ' A new list gets a new position: Mono keeps the old list's one, past its new end.
+            .DataSource = New ArrayList(lst)
             .DisplayMember = "Text"
             .ValueMember = "Value"
             ' Keeps the selection at the same position, or on the new last item when the removed
