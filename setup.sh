@@ -19,7 +19,7 @@ fi
 
 gcc -shared -fPIC -O2 -o "$PRELOAD" "$ROOT/stubs/ptyioctl/ptyioctl.c" -ldl
 for p in "$@"; do
-    dotnet build "$ROOT/$p" -nologo -v q
+    dotnet build "$ROOT/$p" -nologo -v q -clp:ErrorsOnly
 done
 
 # start_unit PORT [DATAFILE]: a pseudo-terminal pair whose one end is linked as PORT, with the
