@@ -9,7 +9,7 @@ PRELOAD=$ROOT/stubs/ptyioctl/ptyioctl.so
 export MONO_IOMAP=all
 
 missing=""
-for p in mono-complete xvfb xauth socat gcc; do
+for p in mono-complete xvfb xauth socat gcc xdg-utils mupdf procps; do
     dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"
 done
 if [ -n "$missing" ]; then

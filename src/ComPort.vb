@@ -11,9 +11,10 @@ Public Class ComPort
     Protected m_Busy As Boolean
     ''' <summary>
     ''' Mono's SerialPort implements neither DataReceived nor the DiscardNull, ParityReplace and
-    ''' ReceivedBytesThreshold setters, which throw NotImplementedException there.
+    ''' ReceivedBytesThreshold setters, which throw NotImplementedException there. frmMain reads
+    ''' it for its own Mono faults.
     ''' </summary>
-    Private Shared ReadOnly m_OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Friend Shared ReadOnly m_OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     ''' <summary>
     ''' The parameterless constructor keeps this flag and a Nothing owner, so the settings dialog
     ''' opens without an owner window.

@@ -394,6 +394,9 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Mono validates every child control before closing and starts with e.Cancel True when
+        ' one fails, such as an empty value box; .NET Framework validates only the active control.
+        If ComPort.m_OnMono Then e.Cancel = False
         ' Change data
         If m_ModifyFlag Then
             ' OK closes without exporting. Cancel keeps the form open.
@@ -413,6 +416,8 @@ Public Class frmMain
             ' process may already be gone.
             If m_oProc IsNot Nothing Then
                 If Not m_oProc.HasExited Then
+                    ' Under Mono m_oProc is xdg-open, which waits for the viewer it started.
+                    If ComPort.m_OnMono Then Process.Start("pkill", "-P " & m_oProc.Id).WaitForExit()
                     m_oProc.Kill()
                 End If
             End If
@@ -823,7 +828,13 @@ Lb_Exit:
         End Try
 
         Try
-            m_oProc = System.Diagnostics.Process.Start(m_HelpFilePath)
+            ' Mono's Process.Start(document) runs the document itself, so there xdg-open opens an
+            ' existing file; a missing one still fails below.
+            If ComPort.m_OnMono AndAlso File.Exists(m_HelpFilePath) Then
+                m_oProc = System.Diagnostics.Process.Start("xdg-open", """" & m_HelpFilePath & """")
+            Else
+                m_oProc = System.Diagnostics.Process.Start(m_HelpFilePath)
+            End If
         Catch ex As Exception
             Message(MesDef.E10, ex.Message)
             m_oProc = Nothing

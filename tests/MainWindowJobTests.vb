@@ -21,6 +21,7 @@ Public Class MainWindowJobTests
         Assert.Equal(New Rectangle(40, 30, 760, 560), f.DesktopBounds)
         f.DesktopBounds = New Rectangle(60, 50, 780, 580)
         f.Close()
+        Assert.False(f.Visible)
         frmMain.WindowLocate.Serialise(Folder & "CDISetting.xml", frmMain.WindowLocate.SerialiseDir.Load, place)
         Assert.Equal(New Rectangle(60, 50, 780, 580), place.WindowRect)
     End Sub

@@ -67,6 +67,31 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Waits up to 10 s until this many help viewers run, and returns how many run.
+    ''' </summary>
+    Private Shared Function Viewers(ByVal wanted As Integer) As Integer
+        Dim n As Integer
+        For i As Integer = 1 To 100
+            n = Process.GetProcessesByName("mupdf-x11").Length
+            If n = wanted Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return n
+    End Function
+
+    <Fact>
+    Public Sub HelpOpensTheHelpFileInAViewerThatClosingEnds()
+        Using f As New frmMain, a As New Answers(Answers.Press("OK"))
+            f.Show()
+            f.mnHelp.PerformClick()
+            Assert.Equal(1, Viewers(1))
+            Assert.Empty(a.Titles)
+            f.Close()
+            Assert.Equal(0, Viewers(0))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub VersionShowsTheAboutBox()
         Using f As New frmMain, a As New Answers(Answers.Press("OK"))
