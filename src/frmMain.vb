@@ -416,7 +416,7 @@ Public Class frmMain
             ' process may already be gone.
             If m_oProc IsNot Nothing Then
                 If Not m_oProc.HasExited Then
-                    ' Under Mono m_oProc is xdg-open, which waits for the viewer it started.
+                    ' Under Mono m_oProc is xdg-open, which waits for its viewer: that one ends first.
                     If ComPort.m_OnMono Then Process.Start("pkill", "-P " & m_oProc.Id).WaitForExit()
                     m_oProc.Kill()
                 End If
