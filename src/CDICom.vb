@@ -47,6 +47,8 @@ Public Class CDICom
 
     Private m_Status As CDIComStatus = CDIComStatus.NotSpecify
     Private m_Buffer As String
+    ' Decodes the received code page 932 bytes, keeping a lead byte until its trail byte comes.
+    Private m_Decoder As System.Text.Decoder = System.Text.Encoding.GetEncoding(932).GetDecoder()
     Public Event Progress(ByVal sender As Object, ByVal e As ComEventArgs)
 
     Public Sub New()
@@ -69,6 +71,7 @@ Public Class CDICom
         Try
             ComOpen()
             m_Buffer = ""
+            m_Decoder.Reset()
             m_Status = CDICom.CDIComStatus.NotSpecify
 
             Select Case cmd
@@ -173,12 +176,13 @@ Public Class CDICom
     End Function
 
     ''' <summary>
-    ''' STX and ETX only change m_Status and are not stored. Every other byte is appended as one
-    ''' character.
+    ''' STX and ETX only change m_Status and are not stored. Every other byte is decoded from code
+    ''' page 932 and appended, so a multibyte character is appended with its last byte.
     ''' </summary>
     Protected Overrides Sub ComReceived(ByVal sender As Object, _
                                         ByVal e As IO.Ports.SerialDataReceivedEventArgs)
         Dim ch As Integer
+        Dim chs(1) As Char
 
         If Com.BytesToRead <= 0 Then
             Exit Sub
@@ -197,7 +201,7 @@ Public Class CDICom
                         m_Status = CDIComStatus.Received
 
                     Case Else
-                        m_Buffer += Chr(ch)
+                        m_Buffer += New String(chs, 0, m_Decoder.GetChars(New Byte() {CByte(ch)}, 0, 1, chs, 0))
                 End Select
             End While
         Catch ex As Exception

@@ -118,6 +118,9 @@ Public Class CDIMap
             If reader IsNot Nothing Then
                 reader.Dispose()
             End If
+            If writer IsNot Nothing Then
+                writer.Dispose()
+            End If
         End Try
         Return status
     End Function

@@ -49,6 +49,9 @@ Public Class ComPort
         End If
 
         With m_com
+            ' PortName and the buffer sizes cannot be set on an open port, so a transfer that is
+            ' running is ended first.
+            If .IsOpen Then .Close()
             .BaudRate = Me.m_Setting.BaudRate
             .DataBits = Me.m_Setting.DataBits
             If Not m_OnMono Then .DiscardNull = m_Setting.DiscardNull
@@ -75,6 +78,7 @@ Public Class ComPort
                 Throw New ApplicationException(ComInitialiseError.ErComInit2.ToString)
             End If
         End With
+        Return True
     End Function
 
     Protected Sub ComOpen()
@@ -121,11 +125,12 @@ Public Class ComPort
     ''' ErComInit1 or ErComInit2 from here.
     ''' </summary>
     Public Function ComSet() As Boolean
-        Dim frm As New frmComSetting(Me.m_Setting, Me.m_SettingFlag)
-        If Windows.Forms.DialogResult.OK = frm.ShowDialog(Me.m_Owner) Then
-            Me.m_Setting = frm.Setting
-            ComInitialise()
-        End If
+        Using frm As New frmComSetting(Me.m_Setting, Me.m_SettingFlag)
+            If Windows.Forms.DialogResult.OK = frm.ShowDialog(Me.m_Owner) Then
+                Me.m_Setting = frm.Setting
+                ComInitialise()
+            End If
+        End Using
     End Function
 
     Public Function ComSetSave(ByVal [filename] As String) As Boolean

@@ -70,14 +70,14 @@ Public Class TextBoxEx1
                 End Select
             Case "."c
                 Select Case (m_Flag1)
-                    Case usageFlag1.ES_None, usageFlag1.ES_Dot, usageFlag1.ES_NumberDot
+                    Case usageFlag1.ES_None, usageFlag1.ES_Dot, usageFlag1.ES_DotCumma, usageFlag1.ES_NumberDot, usageFlag1.ES_NumberDotCumma, usageFlag1.ES_NumberSignDot, usageFlag1.ES_NumberSignDotCumma
                         e.Handled = False
                     Case Else
                         e.Handled = True
                 End Select
             Case ","c
                 Select Case (m_Flag1)
-                    Case usageFlag1.ES_None, usageFlag1.ES_NumberCumma, usageFlag1.ES_HexCumma, usageFlag1.ES_NumberDotCumma
+                    Case usageFlag1.ES_None, usageFlag1.ES_Cumma, usageFlag1.ES_DotCumma, usageFlag1.ES_NumberCumma, usageFlag1.ES_HexCumma, usageFlag1.ES_NumberDotCumma, usageFlag1.ES_NumberSignCumma, usageFlag1.ES_NumberSignDotCumma
                         e.Handled = False
                     Case Else
                         e.Handled = True
@@ -134,8 +134,8 @@ Public Class TextBoxEx1
         '  全角文字用のチェックを追加
         text = MyBase.FilterEx(text)
 
-        ' Only what the base keeps reaches this loop. With EnabledKey at CD_None the base returns
-        ' an empty string, so EnabledKey has to admit the same character classes.
+        ' Only what the base keeps reaches this loop, so EnabledKey has to admit the same character
+        ' classes.
         For Each c As Char In text
 
             Select Case (c)
@@ -174,7 +174,11 @@ Public Class TextBoxEx1
                     Select Case (m_Flag1)
                         Case usageFlag1.ES_None
                         Case usageFlag1.ES_Dot
+                        Case usageFlag1.ES_DotCumma
                         Case usageFlag1.ES_NumberDot
+                        Case usageFlag1.ES_NumberDotCumma
+                        Case usageFlag1.ES_NumberSignDot
+                        Case usageFlag1.ES_NumberSignDotCumma
 
                         Case Else
                             Continue For
@@ -184,9 +188,13 @@ Public Class TextBoxEx1
                 Case ","c
                     Select Case (m_Flag1)
                         Case usageFlag1.ES_None
+                        Case usageFlag1.ES_Cumma
+                        Case usageFlag1.ES_DotCumma
                         Case usageFlag1.ES_NumberCumma
                         Case usageFlag1.ES_HexCumma
                         Case usageFlag1.ES_NumberDotCumma
+                        Case usageFlag1.ES_NumberSignCumma
+                        Case usageFlag1.ES_NumberSignDotCumma
 
                         Case Else
                             Continue For
@@ -205,6 +213,12 @@ Public Class TextBoxEx1
                             Continue For
                     End Select
                     Tmp += c
+
+                ' Any other character is kept only when KeyFilter is ES_None, as in OnKeyPress.
+                Case Else
+                    If (m_Flag1 = usageFlag1.ES_None) Then
+                        Tmp += c
+                    End If
             End Select
         Next
         Return Tmp

@@ -156,8 +156,8 @@ Public Class TextBoxExB
 
     ''' <summary>
     ''' Keeps only characters with codes 0 through 128 that belong to an enabled class. With
-    ''' EnabledKey at CD_None nothing is kept. Each character matches at most one class, so none is
-    ''' added twice.
+    ''' EnabledKey at CD_None every one of them is kept, as every key is let through. Each character
+    ''' matches at most one class, so none is added twice.
     ''' </summary>
     Protected Overridable Function FilterEx(ByVal text As String) As String
         Dim Tmp As String
@@ -171,6 +171,10 @@ Public Class TextBoxExB
             Dim code As Integer
             code = CType(c, IConvertible).ToInt32(Nothing)
             If (code >= 0) And (code <= 128) Then
+                If (m_Filter = usageFilter.CD_None) Then
+                    Tmp += c
+                End If
+
                 If ((CInt(m_Filter) And CInt(usageFilter.CD_Spc)) <> 0) Then
                     If (Char.IsWhiteSpace(c) = True) Then
                         Tmp += c

@@ -249,7 +249,8 @@ Public Class frmMain
         ''' </summary>
         Public Function SaveWindowLocate(ByVal filename As String, ByRef frm As Form) As Boolean
             ' For a maximised or minimised window, RestoreBounds holds the normal-size rectangle
-            ' that is saved instead of the current bounds.
+            ' that is saved instead of the current bounds. A minimised window is saved as normal,
+            ' so the next start does not open minimised.
             Dim rc As Rectangle
             'Windows状態に関して
             If frm.WindowState = FormWindowState.Normal Then
@@ -257,7 +258,7 @@ Public Class frmMain
             Else
                 rc = frm.RestoreBounds    '最小化で保存した値が格納される可能性がある
             End If
-            Dim wl As WindowLocate = New WindowLocate(rc, frm.WindowState)
+            Dim wl As WindowLocate = New WindowLocate(rc, IIf(frm.WindowState = FormWindowState.Minimized, FormWindowState.Normal, frm.WindowState))
             Return wl.Serialise(filename, SerialiseDir.Save, wl)
         End Function
 
@@ -297,6 +298,7 @@ Public Class frmMain
 
             Finally
                 If sr IsNot Nothing Then sr.Dispose()
+                If sw IsNot Nothing Then sw.Dispose()
 
             End Try
             Return ret
@@ -637,6 +639,11 @@ Lb_Exit:
         End Select
 
         Dim org As CDIMap = GetLbReferenceMap()
+        ' A reference file that no longer loads gives an empty map, which is not copied.
+        If org.IsEmpty Then
+            Message(MesDef.E6)
+            Exit Sub
+        End If
         GetControlData(EditArea.AreaAll)
         ' SelectedValue minus OriginalMap1 gives 0 to 2. Edits are pulled from the controls first,
         ' so the comparison sees them.

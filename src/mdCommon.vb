@@ -8,7 +8,7 @@ Module mdCommon
     ''' Returns the chosen path, or "" when the user cancels.
     ''' </summary>
     Public Function FileSaveDialog(Optional ByVal fn As String = "", _
-                                    Optional ByVal fl As String = "All Files(*.*)|(*.*)", _
+                                    Optional ByVal fl As String = "All Files(*.*)|*.*", _
                                     Optional ByVal tl As String = "File Select", _
                                     Optional ByVal op As Boolean = False, _
                                     Optional ByVal ow As System.Windows.Forms.IWin32Window = Nothing _
@@ -38,11 +38,12 @@ Module mdCommon
                 rt = .FileName
             End If
         End With
+        dg.Dispose()
         Return rt
     End Function
 
     Public Function FileOpenDialog(Optional ByVal fn As String = "", _
-                                    Optional ByVal fl As String = "All Files(*.*)|(*.*)", _
+                                    Optional ByVal fl As String = "All Files(*.*)|*.*", _
                                     Optional ByVal tl As String = "File Select", _
                                     Optional ByVal ow As System.Windows.Forms.IWin32Window = Nothing) As String
         Dim dg As New OpenFileDialog
@@ -69,6 +70,7 @@ Module mdCommon
                 rt = .FileName
             End If
         End With
+        dg.Dispose()
         Return rt
     End Function
 
@@ -80,7 +82,7 @@ Module mdCommon
     ''' <summary>
     ''' On Read, st gets the whole file decoded as Shift-JIS (code page 932). On Write, st is
     ''' appended, never overwriting. Any exception is swallowed, leaving st and the file as they
-    ''' were before the failing call.
+    ''' were before the failing call, and the call returns False.
     ''' </summary>
     Public Function Text(ByVal filename As String, ByVal dir As TextFlag, ByRef st As String) As Boolean
 
@@ -92,7 +94,9 @@ Module mdCommon
                 Case TextFlag.Write
                     System.IO.File.AppendAllText(filename, st, sjis)
             End Select
+            Return True
         Catch ex As System.Exception
+            Return False
         End Try
 
     End Function

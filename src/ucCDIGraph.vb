@@ -101,9 +101,9 @@ Partial Public Class ucCDIGraph
                 If rect.Contains(e.Location) Then
 
                     If -1 = CheckPoint(e.Location) Then
-                        Cursor.Current = Cursors.Hand
-                    Else
                         Cursor.Current = Cursors.Cross
+                    Else
+                        Cursor.Current = Cursors.Hand
                     End If
 
                 Else

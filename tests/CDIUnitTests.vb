@@ -45,7 +45,7 @@ Public Class CDIUnitTests
         d.OriginalMap(2).Items(5).Value = 31.5
         d.MapSelect(0).Limit = 15000
         d.MapSelect(1).SelectMap = 7
-        d.TeamName = "Other Team"
+        d.TeamName = "Other チーム"
         Try
             Assert.Equal(CDICom.CDIComStatus.Received, Export(d))
             Assert.True(d.Equals(Import()))

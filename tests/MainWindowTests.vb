@@ -57,12 +57,29 @@ Public Class MainWindowTests
                                    Sub(d)
                                        Answers.Find(Of ComboBox)(d, Function(c) c.Name = "cbPort").SelectedItem = UnitPort
                                        Answers.Press("Cancel")(d)
-                                   End Sub)
+                                   End Sub,
+                                   Answers.Press("OK"),
+                                   Sub(d)
+                                       Answers.Find(Of ComboBox)(d, Function(c) c.Name = "cbPort").SelectedItem = UnitPort
+                                       Answers.Press("OK")(d)
+                                   End Sub,
+                                   Answers.Press("OK"))
                 f.mnSerialSetting.PerformClick()
                 Assert.Equal(SilentPort, LoadPort())
                 f.mnSerialSetting.PerformClick()
                 Assert.Equal(SilentPort, LoadPort())
-                Assert.Equal({"Serial Port", "Serial Port"}, a.Titles)
+
+                ' Chosen while an import waits on the open port, which nobody answers.
+                Using later As New Timer With {.Interval = 500}
+                    AddHandler later.Tick, Sub()
+                                               later.Stop()
+                                               f.mnSerialSetting.PerformClick()
+                                           End Sub
+                    later.Start()
+                    f.btImport.PerformClick()
+                End Using
+                Assert.Equal(UnitPort, LoadPort())
+                Assert.Equal({"Serial Port", "Serial Port", "Comfirmation:Import Data", "Serial Port", "Error: Comunications port"}, a.Titles)
             End Using
         End Using
     End Sub
