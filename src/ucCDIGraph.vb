@@ -26,8 +26,7 @@ Partial Public Class ucCDIGraph
     Private Const FSizeY = 70.0!
 
     ''' <summary>
-    ''' Pixel margins around the plot area. They are also reused as plain numbers in the grid and
-    ''' label tables and as label offsets, so a margin change moves grid lines and labels as well.
+    ''' Pixel margins around the plot area.
     ''' </summary>
     Private Const FSpcT = 20.0!
     Private Const FSpcL = 40.0!
@@ -73,7 +72,7 @@ Partial Public Class ucCDIGraph
 
 
     Private m_FFamily As FontFamily = FontFamily.GenericSansSerif
-    Private m_FStyle As Integer = 0 'FontStyle.Regular
+    Private m_FStyle As Integer = FontStyle.Regular
     Private m_FSize As Single = 11
 
     Private m_CapPen As Pen = Pens.DarkCyan
@@ -148,8 +147,8 @@ Partial Public Class ucCDIGraph
 
 
         ' Pixels per scale unit. For example, a 520 pixel wide control gives (520 - 80) / 110 = 4.
-        Dim rtX As Single = CSng((Me.Width - FSpcL - FSpcR) / FSizeX)
-        Dim rtY As Single = CSng((Me.Height - FSpcT - FSpcB) / FSizeY)
+        Dim rtX As Single = (Me.Width - FSpcL - FSpcR) / FSizeX
+        Dim rtY As Single = (Me.Height - FSpcT - FSpcB) / FSizeY
 
         'DrawZoom Mode
         DrawChartArea(gr, Me.Width / BWidth, Me.Height / BHeight)
@@ -166,21 +165,20 @@ Partial Public Class ucCDIGraph
 #Region "--- Draw Local Function ---"
 
     Private m_DrBack As New ArrayList(New DBase()() {New DBase() { _
-                                                        New DSquare(0.0!, 0.0!, BWidth, BHeight, FSpcT, FSpcT, Brushes.Ivory _
+                                                        New DSquare(0.0!, 0.0!, BWidth, BHeight, 20.0!, 20.0!, Brushes.Ivory _
                                                                     , DBase.ScaleFlag.Use)}})
 
     ''' <summary>
     ''' Three groups in scale units: horizontal lines every 10 units (5 degrees), vertical lines
     ''' every 10 units (1000 RPM), and 1-unit ticks at the odd multiples of 5 (every 500 RPM from
-    ''' 4500). FSpcT, FSpcB and FSizeY appear here only because their values are 20, 30 and 70, so
-    ''' changing one of those constants moves these lines too.
+    ''' 4500).
     ''' </summary>
     Private m_DrGraphL As New ArrayList(New DBase()() { _
     New DBase() { _
                 New DLine(0.0!, 0.0!, FSizeX, 0.0!, Pens.DarkGray) _
                 , New DLine(0.0!, 10.0!, FSizeX, 10.0!, Pens.DarkGray) _
-                , New DLine(0.0!, FSpcT, FSizeX, FSpcT, Pens.DarkGray) _
-                , New DLine(0.0!, FSpcB, FSizeX, FSpcB, Pens.DarkGray) _
+                , New DLine(0.0!, 20.0!, FSizeX, 20.0!, Pens.DarkGray) _
+                , New DLine(0.0!, 30.0!, FSizeX, 30.0!, Pens.DarkGray) _
                 , New DLine(0.0!, 40.0!, FSizeX, 40.0!, Pens.DarkGray) _
                 , New DLine(0.0!, 50.0!, FSizeX, 50.0!, Pens.DarkGray) _
                 , New DLine(0.0!, 60.0!, FSizeX, 60.0!, Pens.DarkGray) _
@@ -188,12 +186,12 @@ Partial Public Class ucCDIGraph
     New DBase() { _
                 New DLine(0.0!, 0.0!, 0.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(10.0!, 0.0!, 10.0!, FSizeY, Pens.DarkGray) _
-                , New DLine(FSpcT, 0.0!, FSpcT, FSizeY, Pens.DarkGray) _
-                , New DLine(FSpcB, 0.0!, FSpcB, FSizeY, Pens.DarkGray) _
+                , New DLine(20.0!, 0.0!, 20.0!, FSizeY, Pens.DarkGray) _
+                , New DLine(30.0!, 0.0!, 30.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(40.0!, 0.0!, 40.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(50.0!, 0.0!, 50.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(60.0!, 0.0!, 60.0!, FSizeY, Pens.DarkGray) _
-                , New DLine(FSizeY, 0.0!, FSizeY, FSizeY, Pens.DarkGray) _
+                , New DLine(70.0!, 0.0!, 70.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(80.0!, 0.0!, 80.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(90.0!, 0.0!, 90.0!, FSizeY, Pens.DarkGray) _
                 , New DLine(100.0!, 0.0!, 100.0!, FSizeY, Pens.DarkGray) _
@@ -215,12 +213,12 @@ Partial Public Class ucCDIGraph
     Private m_DrScaleX As New ArrayList(New DBase()() {New DBase() { _
                                                         New DString(0.0!, 0.0!, "4000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(10.0!, 0.0!, "5000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
-                                                        , New DString(FSpcT, 0.0!, "6000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
-                                                        , New DString(FSpcB, 0.0!, "7000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
+                                                        , New DString(20.0!, 0.0!, "6000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
+                                                        , New DString(30.0!, 0.0!, "7000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(40.0!, 0.0!, "8000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(50.0!, 0.0!, "9000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(60.0!, 0.0!, "10000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
-                                                        , New DString(FSizeY, 0.0!, "11000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
+                                                        , New DString(70.0!, 0.0!, "11000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(80.0!, 0.0!, "12000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(90.0!, 0.0!, "13000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(100.0!, 0.0!, "14000", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
@@ -235,8 +233,8 @@ Partial Public Class ucCDIGraph
                                                         , New DString(0.0!, 60.0!, "20", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(0.0!, 50.0!, "25", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(0.0!, 40.0!, "30", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
-                                                        , New DString(0.0!, FSpcB, "35", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
-                                                        , New DString(0.0!, FSpcT, "40", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
+                                                        , New DString(0.0!, 30.0!, "35", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
+                                                        , New DString(0.0!, 20.0!, "40", m_FFamily, m_FStyle, m_FSize, Brushes.Black) _
                                                         , New DString(0.0!, 10.0!, "45", m_FFamily, m_FStyle, m_FSize, Brushes.Black)}})
 
     Private m_DrTitleY As New ArrayList(New DBase()() {New DBase() { _
@@ -293,7 +291,7 @@ Partial Public Class ucCDIGraph
     Private Sub DrawUnit(ByRef gr As Graphics, Optional ByVal rtX As Single = 1, Optional ByVal rtY As Single = 1)
         gr.ResetTransform()
         gr.SmoothingMode = SmoothingMode.AntiAlias
-        gr.TranslateTransform(FSpcT, Me.Height - FSpcB + 5.0!)
+        gr.TranslateTransform(20.0!, Me.Height - FSpcB + 5.0!)
         DrawGrpDataArray(gr, m_DrScaleX, rtX, rtY)
 
         'Draw Label Left margin
@@ -310,7 +308,7 @@ Partial Public Class ucCDIGraph
 
         gr.ResetTransform()
         gr.PixelOffsetMode = PixelOffsetMode.HighQuality
-        gr.TranslateTransform(0.0! + 0.0!, FSpcT)
+        gr.TranslateTransform(0.0!, FSpcT)
         DrawGrpDataArray(gr, m_DrTitleY, 1, 1)
         ' Transforms accumulate, so this offset is added to the FSpcT already applied. The RPM
         ' title origin ends at (Width - FSpcL, Height - 10).
@@ -324,7 +322,7 @@ Partial Public Class ucCDIGraph
 
         gr.ResetTransform()
         gr.PixelOffsetMode = PixelOffsetMode.Default
-        gr.TranslateTransform(0.0! + 0.0!, 0.0!)
+        gr.TranslateTransform(0.0!, 0.0!)
 
         ' The comparison legend only shows when an original map is also present.
         If m_Map1 IsNot Nothing Then
@@ -377,8 +375,7 @@ Partial Public Class ucCDIGraph
         Dim rt As Integer = -1
 
         If m_Map1 Is Nothing Then Return -1
-        Dim capPointF As PointF = lc
-        Dim capRectF As New RectangleF(capPointF, New SizeF(0.0!, 0.0!))
+        Dim capRectF As New RectangleF(lc, New SizeF(0.0!, 0.0!))
 
         capRectF.Inflate(5.0!, 5.0!)
 
@@ -449,8 +446,7 @@ Partial Public Class ucCDIGraph
         Dim rc As PointF
 
         Dim drArr As New ArrayList(New DBase()() {New DBase(1) {}})
-        Dim check As Integer = m_CapIndex
-        Select Case check
+        Select Case m_CapIndex
             Case -1
                 Return False
             Case 0
@@ -509,8 +505,8 @@ Partial Public Class ucCDIGraph
     Private Function AxisToPoint(ByVal ps As PointF) As PointF
 
 
-        Dim rtX As Single = CSng((Me.Width - FSpcL - FSpcR) / FSizeX)
-        Dim rtY As Single = CSng((Me.Height - FSpcT - FSpcB) / FSizeY)
+        Dim rtX As Single = (Me.Width - FSpcL - FSpcR) / FSizeX
+        Dim rtY As Single = (Me.Height - FSpcT - FSpcB) / FSizeY
 
         ' Converts pixels to scale units, the inverse of PointToAxis. With a 520 by 380 control,
         ' rtX is 4 and rtY is 330/70, about 4.714. Pixel (240, 208.6) then gives scale (50, 30),
@@ -521,8 +517,8 @@ Partial Public Class ucCDIGraph
 
     Private Function PointToAxis(ByVal ps As PointF) As PointF
 
-        Dim rtX As Single = CSng((Me.Width - FSpcL - FSpcR) / FSizeX)
-        Dim rtY As Single = CSng((Me.Height - FSpcT - FSpcB) / FSizeY)
+        Dim rtX As Single = (Me.Width - FSpcL - FSpcR) / FSizeX
+        Dim rtY As Single = (Me.Height - FSpcT - FSpcB) / FSizeY
 
         Dim ll As PointF = DBase.CvtPointF(ps, rtX, rtY)
 
