@@ -372,7 +372,6 @@ Public Class frmMain
         ControlEnabled(EditSts.STInit)
         SetStatusBar(New StatusBarItem())
 
-        Dim si As StatusBarItem = New StatusBarItem()
         Me.m_ToolTip = New ToolTip()
 
         Try
@@ -579,17 +578,15 @@ Lb_Exit:
                 Message(MesDef.M3)
                 Exit Sub
             End If
-            Dim lb As ListBox = lbReference
 
             lst.Add(s)
             ' ArrayList raises no change events, so the source is unbound and rebound to show the
             ' added item.
-            lb.DataSource = Nothing
-            lb.DisplayMember = "Text"
-            lb.ValueMember = "Value"
-            lb.DataSource = lst
-            lb.SelectedItem = s
-            lb = Nothing
+            lbReference.DataSource = Nothing
+            lbReference.DisplayMember = "Text"
+            lbReference.ValueMember = "Value"
+            lbReference.DataSource = lst
+            lbReference.SelectedItem = s
             ' The Static fPath keeps the last folder for the next Open.
             fPath = Path.GetDirectoryName(filepath) & "\"
         End If
@@ -919,7 +916,7 @@ Lb_Exit:
      , tbValue9.Validating, tbValue10.Validating, tbValue11.Validating, tbValue12.Validating, tbValue13.Validating, tbValue14.Validating, tbValue15.Validating, tbValue16.Validating, tbValue17.Validating, tbValue18.Validating, tbValue19.Validating _
      , tbValue20.Validating, tbValue21.Validating, tbValue22.Validating
         For index As Integer = 0 To UBound(m_TbValue, 1)
-            If CType(sender, TextBox) Is m_TbValue(index) Then
+            If sender Is m_TbValue(index) Then
                 ' Unchanged boxes are not rechecked.
                 If Not m_TbValue(index).Modified Then
                     ' No Changes
@@ -929,9 +926,9 @@ Lb_Exit:
                 Dim min, max As Single
                 ' On a parse failure vl stays 0, below the minimum of 20, so the input is
                 ' rejected.
-                Single.TryParse(CType(m_TbValue(index), TextBox).Text, vl)
+                Single.TryParse(m_TbValue(index).Text, vl)
                 If CheckValue(index, vl, min, max) Then
-                    CType(m_TbValue(index), TextBox).Text = vl.ToString("0.0")
+                    m_TbValue(index).Text = vl.ToString("0.0")
                     Me.ucCDIGraph(index) = vl
                 Else
                     MsgBox("You can Input the value, Range (" & min.ToString("0.0") & " To " & max.ToString("0.0") & ")", MsgBoxStyle.Information, "Input Check")
@@ -948,12 +945,12 @@ Lb_Exit:
     Private Sub tbValue_OnEnterFocusMove(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbValue0.OnEnterFocusMove, tbValue22.OnEnterFocusMove
         ' Enter wraps around. Shift+Enter on the first box goes to the last, and Enter on the last
         ' goes to the first. e must be a KeyPressEventArgs.
-        If DirectCast(sender, TextBoxEx1) Is m_TbValue(0) AndAlso Control.ModifierKeys = Keys.Shift Then
+        If sender Is m_TbValue(0) AndAlso Control.ModifierKeys = Keys.Shift Then
             m_TbValue(22).Focus()
             CType(e, KeyPressEventArgs).Handled = True
         End If
 
-        If DirectCast(sender, TextBoxEx1) Is m_TbValue(22) AndAlso Control.ModifierKeys <> Keys.Shift Then
+        If sender Is m_TbValue(22) AndAlso Control.ModifierKeys <> Keys.Shift Then
             m_TbValue(0).Focus()
             CType(e, KeyPressEventArgs).Handled = True
         End If
@@ -984,8 +981,7 @@ Lb_Exit:
     End Sub
 
     Private Sub ucCDIGraph_Changed(ByVal sender As Object, ByVal e As GraphEventArgs) Handles ucCDIGraph.Changed
-        Dim ev As GraphEventArgs = CType(e, GraphEventArgs)
-        Dim ax As CDIMap.Axis = CType(ev.Object, CDIMap.Axis)
+        Dim ax As CDIMap.Axis = CType(e.Object, CDIMap.Axis)
         ' Turns the rpm category into a box index at 500 rpm per step from 4000. Example: 4000
         ' gives 0, 4500 gives 1 and 15000 gives 22, matching the 23 value boxes.
         Dim index As Integer = (ax.Category - 4000.0F) / 500.0F
@@ -993,10 +989,10 @@ Lb_Exit:
         ' CheckValue takes ax.Value ByRef, so the dragged value is already snapped to 0.5 steps
         ' when it is written below.
         If CheckValue(index, ax.Value) Then
-            ' Only status 3 writes the value into the box and the graph. Other statuses are only
+            ' Only MouseUp writes the value into the box and the graph. Other statuses are only
             ' range-checked.
-            If 3 = e.Status Then
-                CType(m_TbValue(index), TextBoxEx1).Text = ax.Value.ToString("0.0")
+            If ucCDIGraph.CDIGrpSts.MouseUp = e.Status Then
+                m_TbValue(index).Text = ax.Value.ToString("0.0")
                 Me.ucCDIGraph(index) = ax.Value
             End If
         Else
@@ -1310,7 +1306,7 @@ Lb_Exit:
         Dim vl As String
         map.Name = Me.tbMapName.Text
         For idx As Integer = 0 To UBound(map.Items)
-            vl = CType(m_TbValue(idx), TextBox).Text
+            vl = m_TbValue(idx).Text
             ' A blank box leaves the item's current value.
             If "" <> vl Then
                 map.Items(idx).Value = CType(vl, Single)
@@ -1338,7 +1334,6 @@ Lb_Exit:
                     cbMapSelect.SelectedValue = CInt(MapList.OriginalMap1)
                 End If
                 index = cbMapSelect.SelectedValue - MapList.OriginalMap1
-                map = New CDIMap
                 ' 編集内容を消さないようにインスタンスを作る
                 map = .OriginalMap(index).Clone()
                 SetControlDataMap(map)
@@ -1359,8 +1354,8 @@ Lb_Exit:
         Me.tbMapName.Text = IIf(Not f, map.Name, "")
 
         For idx As Integer = 0 To UBound(map.Items)
-            CType(m_TbValue(idx), TextBox).Text = IIf(Not f, map.Items(idx).Value.ToString("0.0"), "")
-            CType(m_TbValue(idx), TextBox).Enabled = IIf(Not f, True, False)
+            m_TbValue(idx).Text = IIf(Not f, map.Items(idx).Value.ToString("0.0"), "")
+            m_TbValue(idx).Enabled = Not f
         Next
     End Sub
 
