@@ -67,7 +67,6 @@ Public Class CDICom
         Dim dSt As DateTime
         Dim i As Integer
         Dim rt As Integer
-        Dim cmdEx As Exception
         Try
             ComOpen()
             m_Buffer = ""
@@ -117,7 +116,7 @@ Public Class CDICom
                 If cmd = CDICom.CDIComCmd.CmdImport Then
                     ' Import progress is measured against 1015 received characters. For example,
                     ' 507 characters report 50.
-                    RaiseEvent Progress(Me, New ComEventArgs(CDIComStatus.ImportStart, "", CInt(m_Buffer.Count / 1015 * 100)))
+                    RaiseEvent Progress(Me, New ComEventArgs(CDIComStatus.ImportStart, "", CInt(m_Buffer.Count / CT_MAX_RECIEVE * 100)))
                 End If
 
                 If m_Status = CDICom.CDIComStatus.Received Then
@@ -164,7 +163,6 @@ Public Class CDICom
                     rt = CDIComStatus.ErTimeout
             End Select
         Catch ex As Exception
-            cmdEx = ex
             rt = CDIComStatus.ErCom
         Finally
             ' The port is closed on every path, including exceptions.

@@ -48,28 +48,27 @@ Public Class CDIData
             For Each m As CDIMap In m_OriginalMap
                 For Each c As CDIMap.Axis In m.Items
                     ' One decimal place, so 12.34 is sent as "12.3".
-                    sdt += CStr(c.Value.ToString("0.0"))
+                    sdt += c.Value.ToString("0.0")
                     sdt += Delimt
                 Next
             Next
 
             ' limit
             For Each msm As CDIMapSelect In m_MapSelect
-                sdt += CStr(msm.Limit.ToString())
+                sdt += msm.Limit.ToString()
                 sdt += Delimt
             Next
             ' select
             For Each msm As CDIMapSelect In m_MapSelect
-                sdt += CStr(msm.SelectMap.ToString())
+                sdt += msm.SelectMap.ToString()
                 sdt += Delimt
             Next
 
             ' teamname
-            sdt += CStr(m_TeamName)
+            sdt += m_TeamName
             sdt += Delimt
 
         Catch ex As Exception
-            Dim msg As String = ex.ToString
         End Try
 
         Return sdt
@@ -129,8 +128,6 @@ Public Class CDIData
             m_TeamName = rqst(ln)
 
         Catch ex As Exception
-            Dim msg As String = ex.ToString
-
             rt = CDIDataStatus.ErData
         End Try
 

@@ -63,7 +63,6 @@ Public Class CDIMap
 
         Dim hcdi As dsCDIMapData.tbCDIMapRow
         Dim hvalue As dsCDIMapData.tbValueRow
-        Dim i As Integer
 
         hcdi = ds.tbCDIMap.NewRow
         hcdi.BeginEdit()
@@ -75,7 +74,6 @@ Public Class CDIMap
         hcdi.EndEdit()
         ds.tbCDIMap.Rows.Add(hcdi)
 
-        i = 0
         For Each ax As Axis In Me.m_Value
             hvalue = ds.tbValue.NewRow
             hvalue.BeginEdit()
@@ -84,7 +82,6 @@ Public Class CDIMap
             hvalue.RPM = CInt(ax.Category)
             hvalue.EndEdit()
             ds.tbValue.Rows.Add(hvalue)
-            i += 1
         Next
 
         Return ds

@@ -50,7 +50,6 @@ Public Class CachedcrCDIMap2
     ''' No custom key is built, and the request is not read.
     ''' </summary>
     Public Overridable Function GetCustomizedCacheKey(ByVal request As CrystalDecisions.[Shared].RequestContext) As String Implements ICachedReport.GetCustomizedCacheKey
-        Dim key As String = Nothing
-        Return key
+        Return Nothing
     End Function
 End Class
