@@ -19,23 +19,22 @@ Public Class TextBoxEx1
         ES_Cumma = 8
         ES_Sign = 16
 
-        ES_DotCumma = CInt(ES_Dot) Or CInt(ES_Cumma)
-        ES_NumberDot = CInt(ES_Number) Or CInt(ES_Dot)
-        ES_NumberCumma = CInt(ES_Number) Or CInt(ES_Cumma)
-        ES_NumberDotCumma = CInt(ES_Number) Or CInt(ES_Dot) Or CInt(ES_Cumma)
-        ES_NumberSign = CInt(ES_Number) Or CInt(ES_Sign)
+        ES_DotCumma = ES_Dot Or ES_Cumma
+        ES_NumberDot = ES_Number Or ES_Dot
+        ES_NumberCumma = ES_Number Or ES_Cumma
+        ES_NumberDotCumma = ES_Number Or ES_Dot Or ES_Cumma
+        ES_NumberSign = ES_Number Or ES_Sign
 
-        ES_NumberSignDot = CInt(ES_Number) Or CInt(ES_Sign) Or CInt(ES_Dot)
-        ES_NumberSignCumma = CInt(ES_Number) Or CInt(ES_Sign) Or CInt(ES_Cumma)
-        ES_NumberSignDotCumma = CInt(ES_Number) Or CInt(ES_Sign) Or CInt(ES_Dot) Or CInt(ES_Cumma)
-        ES_HexCumma = CInt(ES_Hex) Or CInt(ES_Cumma)
+        ES_NumberSignDot = ES_Number Or ES_Sign Or ES_Dot
+        ES_NumberSignCumma = ES_Number Or ES_Sign Or ES_Cumma
+        ES_NumberSignDotCumma = ES_Number Or ES_Sign Or ES_Dot Or ES_Cumma
+        ES_HexCumma = ES_Hex Or ES_Cumma
     End Enum
 
 
     Private m_Flag1 As usageFlag1
     Private m_Min As Single
     Private m_Max As Single
-    Private m_save As String
 
     Protected Overloads Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
         ' The base runs first. A key it rejected, or an Enter it consumed to move focus, is left

@@ -74,42 +74,42 @@ Public Class TextBoxExB
             Case Else
                 e.Handled = True
 
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_NMark)) <> 0) Then
-                    Select Case (CInt(Asc(e.KeyChar)))
+                If ((m_Filter And usageFilter.CD_NMark) <> 0) Then
+                    Select Case (Asc(e.KeyChar))
                         Case 35 To 47, 61 To 62
                             e.Handled = False
                     End Select
                 End If
 
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Mark)) <> 0) Then
-                    Select Case (CInt(Asc(e.KeyChar)))
+                If ((m_Filter And usageFilter.CD_Mark) <> 0) Then
+                    Select Case (Asc(e.KeyChar))
                         ' CD_Mark also lets the space through, even without CD_Spc.
                         Case Asc(" "c) To Asc(""""c), Asc("#"c) To Asc("/"c), Asc("["c) To Asc("`"c)
                             e.Handled = False
                     End Select
                 End If
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Num)) <> 0) Then
-                    Select Case (CInt(Asc(e.KeyChar)))
+                If ((m_Filter And usageFilter.CD_Num) <> 0) Then
+                    Select Case (Asc(e.KeyChar))
                         Case Asc("0"c) To Asc("9"c)
                             e.Handled = False
                     End Select
                 End If
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Alpha)) <> 0) Then
-                    Select Case (CInt(Asc(e.KeyChar)))
+                If ((m_Filter And usageFilter.CD_Alpha) <> 0) Then
+                    Select Case (Asc(e.KeyChar))
                         Case Asc("A"c) To Asc("Z"c), _
                              Asc("a"c) To Asc("z"c)
                             e.Handled = False
                     End Select
                 End If
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Spc)) <> 0) Then
-                    Select Case (CInt(Asc(e.KeyChar)))
+                If ((m_Filter And usageFilter.CD_Spc) <> 0) Then
+                    Select Case (Asc(e.KeyChar))
                         Case Asc(" "c)
                             e.Handled = False
                     End Select
                 End If
 
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Ctrl)) <> 0) Then
-                    Select Case (CInt(Asc(e.KeyChar)))
+                If ((m_Filter And usageFilter.CD_Ctrl) <> 0) Then
+                    Select Case (Asc(e.KeyChar))
                         Case 0 To 31
                             e.Handled = False
                     End Select
@@ -127,26 +127,20 @@ Public Class TextBoxExB
     ''' </summary>
     Private Sub _TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
 
-        Dim sa1 As System.Text.StringBuilder
-        Dim sa2 As System.Text.StringBuilder
-
         Dim bb As String
 
         '入力文字をフィルタに通す
         bb = FilterEx(Text)
 
-        sa2 = New System.Text.StringBuilder(bb)
-        sa1 = New System.Text.StringBuilder(Text.Length)
-
         ' The filters only drop characters, so an equal length means the text is unchanged. This
         ' also ends the second TextChanged raised by assigning Text below.
-        If (TextLength() <> sa2.Length) Then
+        If (TextLength() <> bb.Length) Then
             Dim iStart As Integer
             Dim iLen As Integer
 
             iStart = SelectionStart
             iLen = SelectionLength
-            Text = sa2.ToString
+            Text = bb
             If ((iStart >= 0) And (iLen >= 0)) Then
                 SelectionStart = iStart
                 SelectionLength = iLen
@@ -165,29 +159,29 @@ Public Class TextBoxExB
         ' 文字の入れ替えのフィルタとして使用する。元文字数と結果文字数は異なっても良い。
         ' 文字の選択に使用しないでください 
 
-        Tmp = New String("")
+        Tmp = ""
         ' 指定されているJIS コード外以上の全角文字(0x80h 以上)は除去されます
         For Each c As Char In text
             Dim code As Integer
-            code = CType(c, IConvertible).ToInt32(Nothing)
+            code = AscW(c)
             If (code >= 0) And (code <= 128) Then
                 If (m_Filter = usageFilter.CD_None) Then
                     Tmp += c
                 End If
 
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Spc)) <> 0) Then
+                If ((m_Filter And usageFilter.CD_Spc) <> 0) Then
                     If (Char.IsWhiteSpace(c) = True) Then
                         Tmp += c
                     End If
                 End If
 
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Alpha)) <> 0) Then
+                If ((m_Filter And usageFilter.CD_Alpha) <> 0) Then
                     If (Char.IsLower(c) = True) Or (Char.IsUpper(c) = True) Then
                         Tmp += c
                     End If
                 End If
 
-                If ((CInt(m_Filter) And CInt(usageFilter.CD_Num)) <> 0) Then
+                If ((m_Filter And usageFilter.CD_Num) <> 0) Then
                     If (Char.IsDigit(c) = True) Then
                         Tmp += c
                     End If
@@ -195,7 +189,7 @@ Public Class TextBoxExB
 
                 ' Either mark flag admits Char.IsPunctuation characters, such as '-', '.', ',' and
                 ' '#'. Symbols such as '+', '=', '<' and '>' are not punctuation and are dropped.
-                If ((CInt(m_Filter) And (CInt(usageFilter.CD_NMark) Or CInt(usageFilter.CD_Mark))) <> 0) Then
+                If ((m_Filter And (usageFilter.CD_NMark Or usageFilter.CD_Mark)) <> 0) Then
                     If (Char.IsPunctuation(c) = True) Then
                         Tmp += c
                     End If
